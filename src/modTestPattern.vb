@@ -192,7 +192,7 @@ Module modTestPattern
             .Top = Height / 2
         End With
 
-        Dim shapeNames(1) As String
+        Dim shapeNames(0) As String
         shapeNames(0) = shp02.Name
         Dim ppshr As PowerPoint.ShapeRange = ppsl.Shapes.Range(shapeNames)
         ' msoTrue aligns relative to the slide, so this centres the logo horizontally; the top
