@@ -60,7 +60,7 @@ Module modPlaceHolders
                     Case tagType.Bookmark
                         slide.Tags.Add("Bookmark", "True")
                     Case tagType.PlaceHolder
-                        slide.Tags.Add("TestPattern", "True")
+                        slide.Tags.Add("PlaceHolder", "True")
                     Case tagType.TestPattern
                         slide.Tags.Add("TestPattern", "True")
                 End Select
@@ -70,7 +70,7 @@ Module modPlaceHolders
                     Case tagType.Bookmark
                         slide.Tags.Add("Bookmark", "")
                     Case tagType.PlaceHolder
-                        slide.Tags.Add("TestPattern", "")
+                        slide.Tags.Add("PlaceHolder", "")
                     Case tagType.TestPattern
 
                         slide.Tags.Add("TestPattern", "")

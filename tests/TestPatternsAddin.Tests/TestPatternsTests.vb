@@ -166,6 +166,17 @@ Public Class TestPatternsTests
     End Sub
 
     <Fact>
+    Public Sub ThePlaceHolderFlagIsSetAndClearedApartFromTheTestPatternFlag()
+        Dim slide = Run(Host.Open(960, 540, 1), "3").ActivePresentation.Slides(2)
+
+        SetSlideTag(slide, tagType.PlaceHolder)
+        Assert.True(GetSlideTag(slide, tagType.PlaceHolder))
+        SetSlideTag(slide, tagType.PlaceHolder, True)
+        Assert.False(GetSlideTag(slide, tagType.PlaceHolder))
+        Assert.Equal(3, GetSlideTagTestPattern(slide))
+    End Sub
+
+    <Fact>
     Public Sub TextRampRowsGrowByFivePointsAndEachReachesPastTheRightEdge()
         Dim slide = Run(Host.Open(960, 540, 1), "1").ActivePresentation.Slides(2)
         Dim rows = slide.Shapes(1).GroupItems
