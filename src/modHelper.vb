@@ -198,7 +198,7 @@ Module modHelper
                     ' Centred, e.g. a 200 wide bar with 40 wide text starts at 80.
                     g.DrawString(text,
                                  Me.Font,
-                                 Brushes.Black,
+                                 fontBrush,
                                  Convert.ToSingle((Me.Width / 2D) - (textSize.Width / 2F)),
                                  Convert.ToSingle((Me.Height / 2D) - (textSize.Height / 2F)))
                 End Using
