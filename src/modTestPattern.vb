@@ -244,7 +244,6 @@ Module modTestPattern
     End Sub
 
     Private Sub AddShape_Sweep(ByVal ppsl As PowerPoint.Slide, ByVal Width As Integer, ByVal Height As Integer, ByVal horizontal As Boolean)
-        Dim newshapes As New List(Of String)
         Dim shp02 As PowerPoint.Shape
 
         shp02 = ppsl.Shapes.AddShape(MsoAutoShapeType.msoShapeRectangle, 0, 0, Width, Height)
@@ -263,7 +262,6 @@ Module modTestPattern
             .Fill.GradientStops(1).Color.RGB = ConvertToBGR(Color.White)
             .Fill.GradientStops(2).Color.RGB = ConvertToBGR(Color.Black)
             .Name = "Sweep"
-            newshapes.Add(.Name)
 
         End With
     End Sub
@@ -272,7 +270,6 @@ Module modTestPattern
         Dim shp02 As PowerPoint.Shape
         ' Target width-to-height ratio, compared below with the ratio of the inserted media.
         Dim aspect As Single = CSng(width / height)
-        Dim mEffect As PowerPoint.Effect
 
         Try
             shp02 = ppsl.Shapes.AddMediaObject2("Test.mov", MsoTriState.msoFalse, MsoTriState.msoTrue, left, top, width, height)
@@ -292,7 +289,7 @@ Module modTestPattern
 
             End With
 
-            mEffect = ppsl.TimeLine.MainSequence.AddEffect(shp02, _
+            ppsl.TimeLine.MainSequence.AddEffect(shp02, _
             PowerPoint.MsoAnimEffect.msoAnimEffectMediaPlay, _
             PowerPoint.MsoAnimateByLevel.msoAnimateLevelNone, _
             PowerPoint.MsoAnimTriggerType.msoAnimTriggerAfterPrevious, _
