@@ -8,7 +8,7 @@ Module modHelper
         '          14               2010               14.0
         '          12               2007               12.0
         '          11               2003               11.0
-        Dim version As String = Globals.ThisAddIn.Application.ProductCode.ToString()
+        Dim version As String = Globals.ThisAddIn.Application.ProductCode
         Dim returnVersion As Integer
         ' Characters at positions 3 and 4 of the product code hold the major version, so a code
         ' with "15" there gives 15; non-digits there make the parse throw.
@@ -175,7 +175,7 @@ Module modHelper
             If Me.ShowPercents Then
                 ' Needs Maximum above Minimum. Integer assignment rounds, e.g. value 2 of 0 to 3
                 ' gives 66.67, shown as 67.
-                Dim procent As Integer = (CDbl((Me.Value - Me.Minimum) * 100) / CDbl((Me.Maximum - Me.Minimum)))
+                Dim procent As Integer = ((Me.Value - Me.Minimum) * 100) / (Me.Maximum - Me.Minimum)
 
                 ' With percents on, LabelFormat is a composite format with {0}, e.g. "{0} done"
                 ' shows "67 done"; with percents off it is drawn as is, and nothing is drawn if it
@@ -199,8 +199,8 @@ Module modHelper
                     g.DrawString(text,
                                  Me.Font,
                                  fontBrush,
-                                 Convert.ToSingle((Me.Width / 2D) - (textSize.Width / 2F)),
-                                 Convert.ToSingle((Me.Height / 2D) - (textSize.Height / 2F)))
+                                 (Me.Width / 2D) - (textSize.Width / 2F),
+                                 (Me.Height / 2D) - (textSize.Height / 2F))
                 End Using
             End Using
         End Sub
